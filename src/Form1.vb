@@ -218,7 +218,7 @@ Public Class Form1
         fileSeq += 1
         ' A crop whose JPEG is under 50,000 bytes is deleted and so left out of the preview. Its
         ' number is still used up.
-        ppic1.Save(outPath & "\" & fileSeq & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
@@ -248,7 +248,7 @@ Public Class Form1
         Areas = New Rectangle(x, y, w, h)
         ppic1 = pic1.Clone(Areas, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         fileSeq += 1
-        ppic1.Save(outPath & "\" & fileSeq & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
@@ -279,7 +279,7 @@ Public Class Form1
         Areas = New Rectangle(x, y, w, h)
         ppic1 = pic1.Clone(Areas, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         fileSeq += 1
-        ppic1.Save(outPath & "\" & fileSeq & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
@@ -310,7 +310,7 @@ Public Class Form1
         Areas = New Rectangle(x, y, w, h)
         ppic1 = pic1.Clone(Areas, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         fileSeq += 1
-        ppic1.Save(outPath & "\" & fileSeq & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
