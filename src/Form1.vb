@@ -30,14 +30,14 @@ Public Class Form1
         www1.ShowPrintPreviewDialog()
     End Sub
     ''' <summary>
-    ''' Deletes every subfolder of the application directory whose path contains "temp_". Delete
+    ''' Deletes every subfolder of the application directory whose name contains "temp_". Delete
     ''' errors are ignored, so a folder still in use is left for a later call.
     ''' </summary>
     Private Sub DeleteTempPath()
         Dim fList As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         fList = My.Computer.FileSystem.GetDirectories(My.Application.Info.DirectoryPath)
         For i As Integer = 0 To fList.Count - 1
-            If InStr(fList(i), "temp_") > 0 Then
+            If InStr(My.Computer.FileSystem.GetName(fList(i)), "temp_") > 0 Then
                 Try
                     My.Computer.FileSystem.DeleteDirectory(fList(i), Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
                 Catch ex As Exception
@@ -219,6 +219,7 @@ Public Class Form1
         ' A crop whose JPEG is under 50,000 bytes is deleted and so left out of the preview. Its
         ' number is still used up.
         ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Dispose()
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
@@ -249,6 +250,7 @@ Public Class Form1
         ppic1 = pic1.Clone(Areas, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         fileSeq += 1
         ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Dispose()
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
@@ -280,6 +282,7 @@ Public Class Form1
         ppic1 = pic1.Clone(Areas, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         fileSeq += 1
         ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Dispose()
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
@@ -311,6 +314,7 @@ Public Class Form1
         ppic1 = pic1.Clone(Areas, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         fileSeq += 1
         ppic1.Save(System.IO.Path.Combine(outPath, fileSeq & ".jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
+        ppic1.Dispose()
         If My.Computer.FileSystem.GetFileInfo(outPath & "\" & fileSeq & ".jpg").Length < 50000 Then
             Try
                 My.Computer.FileSystem.DeleteFile(outPath & "\" & fileSeq & ".jpg")
@@ -447,6 +451,7 @@ Public Class Form1
         thisProcss.StartInfo.RedirectStandardError = True
         thisProcss.StartInfo.CreateNoWindow = True
         thisProcss.Start()
+        thisProcss.BeginErrorReadLine()
         res = thisProcss.StandardOutput.ReadToEnd
         thisProcss.Close()
         thisProcss.Dispose()
@@ -465,6 +470,7 @@ Public Class Form1
                 thisProcss.StartInfo.RedirectStandardError = True
                 thisProcss.StartInfo.CreateNoWindow = True
                 thisProcss.Start()
+                thisProcss.BeginErrorReadLine()
                 res = thisProcss.StandardOutput.ReadToEnd
                 thisProcss.Close()
                 thisProcss.Dispose()
@@ -480,9 +486,13 @@ Public Class Form1
         fList = My.Computer.FileSystem.GetFiles(toDir, FileIO.SearchOption.SearchAllSubDirectories, outFile & "*.pdf")
         ' With no matches this gives a zero-length array, so the caller's page loop does nothing.
         ReDim rFiles(fList.Count - 1)
+        Dim pageNo(fList.Count - 1) As Double
         For i As Integer = 0 To fList.Count - 1
             rFiles(i) = fList(i)
+            pageNo(i) = Val(Mid(My.Computer.FileSystem.GetName(fList(i)), Len(outFile) + 1))
         Next
+        ' In page order: the number after the name, so page 10 follows page 9.
+        Array.Sort(pageNo, rFiles)
 
 
     End Sub
@@ -556,6 +566,7 @@ Public Class Form1
         thisProcss.StartInfo.RedirectStandardError = True
         thisProcss.StartInfo.CreateNoWindow = True
         thisProcss.Start()
+        thisProcss.BeginErrorReadLine()
         res = thisProcss.StandardOutput.ReadToEnd
         thisProcss.Close()
         thisProcss.Dispose()
@@ -572,6 +583,7 @@ Public Class Form1
                 thisProcss.StartInfo.RedirectStandardError = True
                 thisProcss.StartInfo.CreateNoWindow = True
                 thisProcss.Start()
+                thisProcss.BeginErrorReadLine()
                 res = thisProcss.StandardOutput.ReadToEnd
                 thisProcss.Close()
                 thisProcss.Dispose()

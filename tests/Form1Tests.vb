@@ -31,6 +31,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub DamagedPdfWithManyWarningsStillCutsItsLabels()
+        ' A PDF with no cross-reference table, in grey squares, that draws a missing image 3000
+        ' times: Ghostscript repairs it and writes some 87,000 bytes of warnings to standard error.
+        Dim content = String.Join(" ", From x In Enumerable.Range(0, 119), y In Enumerable.Range(0, 169) Select $".{Int(Rnd() * 10)} g {x * 5} {y * 5} 5 5 re f") &
+            String.Concat(Enumerable.Repeat(" /Im Do", 3000))
+        Dim pdf = IO.Path.Combine(IO.Path.GetTempPath(), "damaged.pdf")
+        IO.File.WriteAllText(pdf, "%PDF-1.4" & vbLf & "1 0 obj <</Type/Catalog/Pages 2 0 R>> endobj" & vbLf & "2 0 obj <</Type/Pages/Kids[3 0 R]/Count 1>> endobj" & vbLf &
+            "3 0 obj <</Type/Page/Parent 2 0 R/MediaBox[0 0 595 842]/Contents 4 0 R>> endobj" & vbLf &
+            "4 0 obj <</Length " & content.Length & ">> stream" & vbLf & content & vbLf & "endstream endobj" & vbLf & "trailer <</Root 1 0 R>>" & vbLf)
+        ' A Ghostscript still running after a minute has hung: ending it fails the test.
+        Using hang As New Threading.Timer(Sub(state) Array.ForEach(Process.GetProcesses(), Sub(p) If IO.Path.GetFileName(p.ProcessName) = "gs" Then p.Kill()), Nothing, 60000, -1)
+            Assert.Equal(4, ReadPdf(Function(f) f.統一ToolStripMenuItem, pdf).crops.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PasswordPdfAsksOnceThenSplits()
         Dim pdf = MakePdf("locked", Noise & "showpage", "secret")
         Dim result = ReadPdf(Function(f) f.統一ToolStripMenuItem, pdf, "secret")
@@ -49,5 +65,17 @@ Public Class Form1Tests
             form.Close()
         End Using
         Assert.False(IO.Directory.Exists(IO.Path.Combine(dir, "temp_new")))
+    End Sub
+
+    <Fact>
+    Public Sub StartUnderATempFolderKeepsTheProgramsOwnFolders()
+        FirstStart()
+        Dim dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "temp_install", "gsbin")).Parent.FullName
+        IO.File.Copy(GetType(pdf_print.Form1).Assembly.Location, IO.Path.Combine(dir, "pdfprint.exe"), True)
+        ProgramDir(Assembly.LoadFile(IO.Path.Combine(dir, "pdfprint.exe")))
+        Using form As New pdf_print.Form1
+            form.Show()
+        End Using
+        Assert.True(IO.Directory.Exists(IO.Path.Combine(dir, "gsbin")))
     End Sub
 End Class

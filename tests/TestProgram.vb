@@ -9,11 +9,11 @@ Module TestProgram
     ''' <summary>
     ''' The folder of pdfprint.exe beside the tests. My.Application.Info names the entry
     ''' assembly's folder, and under the test host that is not the program, so this thread's
-    ''' My.Application is pointed at the program first.
+    ''' My.Application is pointed at the program first, or at a copy of it installed elsewhere.
     ''' </summary>
-    Function ProgramDir() As String
+    Function ProgramDir(Optional installed As Assembly = Nothing) As String
         GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", BindingFlags.NonPublic Or BindingFlags.Instance) _
-            .SetValue(pdf_print.My.Application, New ApplicationServices.AssemblyInfo(GetType(pdf_print.Form1).Assembly))
+            .SetValue(pdf_print.My.Application, New ApplicationServices.AssemblyInfo(If(installed, GetType(pdf_print.Form1).Assembly)))
         Return pdf_print.My.Application.Info.DirectoryPath
     End Function
 
