@@ -521,7 +521,7 @@ Public Class Form1
         For cnt As Integer = 0 To images.Count - 1
             barText = barscan.Decode(CType(images(cnt), Bitmap)).Text
             If images(cnt).Width >= images(cnt).Height * 2 Then
-                barImage = barEncoder.Encode(CType(13, MessagingToolkit.Barcode.BarcodeFormat), "*" & barText & "*")
+                barImage = barEncoder.Encode(MessagingToolkit.Barcode.BarcodeFormat.Code39, "*" & barText & "*")
                 barResult = Spire.Pdf.Graphics.PdfImage.FromImage(barImage)
 
                 pages(0).ReplaceImage(cnt, barResult)
