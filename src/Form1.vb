@@ -89,15 +89,15 @@ Public Class Form1
         ' value.
         imgDPI = 300
         Select Case imgDPI
-            Case "200"
+            Case 200
                 dpiRate = 1
-            Case "300"
+            Case 300
                 dpiRate = 1.5
-            Case "400"
+            Case 400
                 dpiRate = 2
-            Case "600"
+            Case 600
                 dpiRate = 3
-            Case "1200"
+            Case 1200
                 dpiRate = 6
         End Select
         ' Cleared for each file so the password prompt in PDFtoPDF1 and PDFtoImage appears again.
